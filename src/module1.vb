@@ -94,6 +94,8 @@ Module Module1
         run_once_flag = 0
         Call frmLorveraDisclaimer.Show()
         Call frmLorveraMain.Show()
+        ' Runs the message loop until the main window is closed.
+        Application.Run(frmLorveraMain)
 
     End Sub
 
