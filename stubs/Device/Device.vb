@@ -117,7 +117,8 @@ Module Device
             Case "v"c : MoveTo(target, Convert.ToInt32(data.Substring(0, 5), 16)) : accel = Convert.ToInt32(data.Substring(5), 16)
         End Select
         Report(body)
-        Dim status As String = body.Substring(0, 2) & Position().ToString("X6") & "0" & If(Position() = target, "F", "0") & "00"
+        Dim here As Integer = Position()
+        Dim status As String = body.Substring(0, 2) & here.ToString("X6") & "0" & If(here = target, "F", "0") & "00"
         port.Write(Chr(2) & status & Checksum(status) & Chr(3))
     End Sub
 
