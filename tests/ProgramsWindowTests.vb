@@ -40,6 +40,22 @@ Public Class ProgramsWindowTests
             End Sub)
     End Sub
 
+    ''' <summary>Character 10 of a reply is a hex digit: A has bit 0 clear, which stops a manual run.</summary>
+    <Theory>
+    <InlineData(0, ":01030400A800")>
+    <InlineData(1, ChrW(2) & "0n000000A000")>
+    Public Sub TickReadsTheStatusDigitAsHex(ByVal framing As Integer, ByVal status As String)
+        OnWindowThread(
+            Sub()
+                Dim window As frmLorveraPrograms = OpenProgramsWindow(framing)
+                step_segment = 0
+                response = status
+                run_progs_manual = 1
+                window.GetType().GetMethod("tmrAutoMode_Tick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(window, {Nothing, EventArgs.Empty})
+                Assert.Equal(0S, run_progs_manual)
+            End Sub)
+    End Sub
+
     <Fact>
     Public Sub StopEndsPlaybackAndEnablesTheRows()
         OnWindowThread(
