@@ -33,6 +33,8 @@ Public Class ProgramsWindowTests
                 SetUpSteps(window)
                 Dim before As Integer = DeviceLog().Length
                 window.cmdRun.PerformClick()
+                ' The first step begins at 23:59:59, and the clock has since passed midnight.
+                steptime_start = 86399
                 Dim steps As String = "(?s)stands at 5.00 mm.*stands at 10.00 mm.*stands at 25.00 mm.*stands at 30.00 mm"
                 Assert.True(WaitFor(Function() Text.RegularExpressions.Regex.IsMatch(DeviceLog().Substring(before), steps)))
                 Assert.DoesNotContain("stands at 20.00 mm", DeviceLog().Substring(before))
