@@ -61,8 +61,8 @@ Friend Module Harness
         End Using
     End Function
 
-    ''' <summary>Raises a control's event as a user's action would, through its protected On method.</summary>
-    Sub Raise(ByVal control As Control, ByVal method As String, ByVal args As EventArgs)
+    ''' <summary>Raises a control's or timer's event as a user's action or a tick would, through its protected On method.</summary>
+    Sub Raise(ByVal control As ComponentModel.Component, ByVal method As String, ByVal args As EventArgs)
         control.GetType().GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(control, {args})
     End Sub
 End Module

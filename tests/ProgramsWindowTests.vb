@@ -53,7 +53,7 @@ Public Class ProgramsWindowTests
                 step_segment = 0
                 response = status
                 run_progs_manual = 1
-                window.GetType().GetMethod("tmrAutoMode_Tick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(window, {Nothing, EventArgs.Empty})
+                Raise(window.tmrAutoMode, "OnTick", EventArgs.Empty)
                 Assert.Equal(0S, run_progs_manual)
             End Sub)
     End Sub
